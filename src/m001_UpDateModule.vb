@@ -3,7 +3,7 @@ Module m001_UpDateModule
     #Region "取得檔案版本和所有資訊"
     '取得檔案全部版本和說明
     Public Declare Function apiGetFileVersionInfoSize Lib "version.dll" Alias "GetFileVersionInfoSizeA" (ByVal lptstrFilename As String, ByVal lpdwHandle As Long) As Long
-    Public Declare Function apiGetFileVersionInfo Lib "version.dll" Alias "GetFileVersionInfoA" (ByVal lptstrFilename As String, ByVal dwHandle As Long, ByVal dwLen As Long, ByVal lpData As String) As Long
+    Public Declare Function apiGetFileVersionInfo Lib "version.dll" Alias "GetFileVersionInfoA" (ByVal lptstrFilename As String, ByVal dwHandle As Long, ByVal dwLen As Long, ByVal lpData As Byte()) As Long
 
     Public Structure VS_FIXEDFILEINFO
         Dim dwSignature As Long
@@ -29,7 +29,7 @@ Module m001_UpDateModule
     End Function
 
     Public Function HIWORD(ByVal x As Long) As Int32
-        HIWORD = x \ 65535
+        HIWORD = x \ 65536
     End Function
 
     Public Function 取得檔案版本all(ByVal FileName As String) As String
@@ -38,7 +38,6 @@ Module m001_UpDateModule
         Dim Garbage As Long
 
         Dim Info As VS_FIXEDFILEINFO
-        Dim strData As String
 
         ' A blank or whitespace-only name returns an empty string before any API call.
         If Trim(FileName) = "" Then
@@ -55,9 +54,10 @@ Module m001_UpDateModule
         End If
         Dim bytDataBuff As Byte() = New Byte(3) {}
         ' Get the version information
-        strData = Data(1024)
-
-        Garbage = apiGetFileVersionInfo(FileName, &H0, 1024, strData)
+        Garbage = apiGetFileVersionInfo(FileName, &H0, 1024, Data)
+        ' VS_FIXEDFILEINFO stands at offset 40 of the version block.
+        Info.dwFileVersionMS = BitConverter.ToUInt32(Data, 48)
+        Info.dwFileVersionLS = BitConverter.ToUInt32(Data, 52)
 
         Dim Result As String
 
