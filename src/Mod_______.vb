@@ -6,9 +6,13 @@ Module Mod關閉執行中程式
         For Each GetProcess In ProcessList
             ' ProcessName carries no extension and the match is case-sensitive, so the first match
             ' wins.
-            If GetProcess.ProcessName = ExeName Then
-                Return GetProcess.Id
-            End If
+            ' A process that ends after the list is taken has no name to read any more: it is skipped.
+            Try
+                If GetProcess.ProcessName = ExeName Then
+                    Return GetProcess.Id
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
 
         GetProcess = Nothing
@@ -30,7 +34,7 @@ Module Mod關閉執行中程式
             ' Blocks until the process has ended before returning.
             GetProcess.WaitForExit()
 
-        Catch ex As NullReferenceException
+        Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
 
