@@ -1,7 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Threading
-
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Runs UpdatePrg.exe as its users do and works its window through xdotool and xclip.
@@ -38,15 +34,24 @@ Module Desktop
         Output("xdotool", "mousemove --window " & FindWindow(name) & " 5 5 click 1")
     End Sub
 
+    Private lastText As String = ""
+
     ' Waits for a message box, copies its text as a user would with Ctrl+C, and presses Enter.
-    ' Gives "" when owner ends first or nothing comes within 30 seconds.
+    ' Gives "" when owner ends first or nothing comes within 30 seconds. Ctrl+C is pressed again
+    ' while the clipboard still holds the text of the message box before, until 5 seconds pass.
     Function AnswerMessage(Optional owner As Process = Nothing) As String
         For i = 1 To 150
             Dim ok = Output("xdotool", "search --onlyvisible --name ^OK$").Split(ChrW(10))(0)
             If ok <> "" Then
-                Output("xdotool", "key ctrl+c")
-                Thread.Sleep(500)
-                Dim text = Output("xclip", "-o -selection clipboard")
+                Output("xdotool", "mousemove --window " & ok & " 5 5")
+                Dim text = ""
+                For j = 1 To 20
+                    Output("xdotool", "key ctrl+c")
+                    Thread.Sleep(250)
+                    text = Output("xclip", "-o -selection clipboard")
+                    If text <> "" AndAlso text <> lastText Then Exit For
+                Next
+                lastText = text
                 Output("xdotool", "key Return")
                 SpinWait.SpinUntil(Function() Not Output("xdotool", "search --onlyvisible --name ^OK$").Contains(ok), 10000)
                 Return text
@@ -55,6 +60,21 @@ Module Desktop
             Thread.Sleep(200)
         Next
         Return ""
+    End Function
+
+    ' Runs action on this thread and closes each modal dialog that it shows; gives how many it closed.
+    Function CloseDialogs(action As Action) As Integer
+        Dim closed = 0
+        Using timer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+            AddHandler timer.Tick, Sub()
+                                       For Each dialog In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                           dialog.Close()
+                                           closed += 1
+                                       Next
+                                   End Sub
+            action()
+        End Using
+        Return closed
     End Function
 
     ' A copy of a native program that runs until it is ended, as Target.exe, the program being updated.

@@ -1,6 +1,3 @@
-Imports System.Diagnostics
-Imports Xunit
-
 Public Class StartTests
     <Fact>
     Sub WindowShowsBothPathsAndTheVersion()
@@ -11,6 +8,7 @@ Public Class StartTests
                 Assert.NotNull(FindWindow("Ver : " & FileVersionInfo.GetVersionInfo(Exe).FileVersion))
             Finally
                 p.Kill()
+                p.WaitForExit()
             End Try
         End Using
     End Sub

@@ -1,9 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Threading
-Imports Xunit
-Imports UpdatePrg
-
 Public Class UpdateTests
     <Fact>
     Sub UpdateEndsTheTargetCopiesTheSourceAndStartsItAgain()
@@ -20,7 +14,7 @@ Public Class UpdateTests
             Dim again = Process.GetProcessesByName("Target").Single()
             again.Kill()
             Assert.NotEqual(target.Id, again.Id)
-            SpinWait.SpinUntil(Function() Not Process.GetProcessesByName("Target").Any(), 10000)
+            SpinWait.SpinUntil(Function() Not Directory.Exists("/proc/" & again.Id), 10000)
         End Using
     End Sub
 
@@ -37,6 +31,8 @@ Public Class UpdateTests
             Finally
                 p.Kill()
                 target.Kill()
+                p.WaitForExit()
+                target.WaitForExit()
             End Try
         End Using
     End Sub
@@ -49,7 +45,9 @@ Public Class UpdateTests
             Mod關閉執行中程式.CloseProcess(id)
             Assert.True(target.HasExited)
             Assert.Equal(0, Mod關閉執行中程式.ShowProcess("Target"))
-            Mod關閉執行中程式.CloseProcess(0)
+            Assert.Equal(0, CloseDialogs(Sub() Mod關閉執行中程式.CloseProcess(0)))
+            ' A process that has ended already is reported, and CloseProcess returns.
+            Assert.Equal(1, CloseDialogs(Sub() Mod關閉執行中程式.CloseProcess(id)))
         End Using
     End Sub
 End Class

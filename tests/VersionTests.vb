@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.Windows.Forms
-Imports Xunit
-Imports UpdatePrg
-
 Public Class VersionTests
     <Fact>
     Sub VersionIsReadFromTheFile()
@@ -12,17 +7,7 @@ Public Class VersionTests
 
     <Fact>
     Sub FileWithoutVersionWarnsAndGivesNothing()
-        Dim warnings = 0
-        Using timer As New Timer With {.Interval = 200, .Enabled = True}
-            AddHandler timer.Tick, Sub()
-                                       For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                           dialog.Close()
-                                           warnings += 1
-                                       Next
-                                   End Sub
-            Assert.Equal("", m001_UpDateModule.取得檔案版本all("/usr/bin/xclock"))
-        End Using
-        Assert.Equal(1, warnings)
+        Assert.Equal(1, CloseDialogs(Sub() Assert.Equal("", m001_UpDateModule.取得檔案版本all("/usr/bin/xclock"))))
     End Sub
 
     <Fact>
