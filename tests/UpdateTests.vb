@@ -4,10 +4,12 @@ Public Class UpdateTests
         Dim app = CopyTarget("/usr/bin/xclock"), source = CopyTarget("/usr/bin/xeyes")
         Using target = StartTarget(app), p = Run(source & "/Target.exe," & app & "/Target.exe,Target", app)
             Click("更新")
-            Dim said = ""
-            Do Until p.HasExited
-                said &= AnswerMessage(p)
-            Loop
+            Dim said = "", text As String
+            Do
+                text = AnswerMessage(p)
+                said &= text
+            Loop Until text = ""
+            Assert.True(p.WaitForExit(10000))
             Assert.Contains("更新完畢", said)
             Assert.True(target.HasExited)
             Assert.Equal(File.ReadAllBytes(source & "/Target.exe"), File.ReadAllBytes(app & "/Target.exe"))
