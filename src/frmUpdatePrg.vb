@@ -87,7 +87,7 @@ OKOK:
         Try
             Dim theDir As New System.IO.DirectoryInfo(Path)
             Dim theDirSecy As System.Security.AccessControl.DirectorySecurity = theDir.GetAccessControl()
-            Dim filerule As New System.Security.AccessControl.FileSystemAccessRule("Everyone", FileSystemRights.FullControl, _
+            Dim filerule As New System.Security.AccessControl.FileSystemAccessRule(System.Security.Principal.WindowsIdentity.GetCurrent().Name, FileSystemRights.FullControl, _
                                                AccessControlType.Allow)
             theDirSecy.AddAccessRule(filerule)
             theDir.SetAccessControl(theDirSecy)
