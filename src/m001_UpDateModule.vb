@@ -35,7 +35,6 @@ Module m001_UpDateModule
     Public Function 取得檔案版本all(ByVal FileName As String) As String
         Dim Data(1024) As Byte
         Dim Length As Long
-        Dim Garbage As Long
 
         Dim Info As VS_FIXEDFILEINFO
 
@@ -52,19 +51,15 @@ Module m001_UpDateModule
             MsgBox("Not a 32-bit executable!")
             Return ""
         End If
-        Dim bytDataBuff As Byte() = New Byte(3) {}
         ' Get the version information
-        Garbage = apiGetFileVersionInfo(FileName, &H0, 1024, Data)
+        apiGetFileVersionInfo(FileName, &H0, 1024, Data)
         ' VS_FIXEDFILEINFO stands at offset 40 of the version block.
         Info.dwFileVersionMS = BitConverter.ToUInt32(Data, 48)
         Info.dwFileVersionLS = BitConverter.ToUInt32(Data, 52)
 
-        Dim Result As String
-
         ' Builds the a.b.c.d string: the MS word gives the first two parts and the LS word gives
         ' the last two.
-        Result = CStr(Val(Str(HIWORD(Info.dwFileVersionMS)))) & "." & CStr(Val(Str(LOWORD(Info.dwFileVersionMS)))) & "." & CStr(Val(Str(HIWORD(Info.dwFileVersionLS)))) & "." & CStr(Val(Str(LOWORD(Info.dwFileVersionLS))))
-        Return Result
+        Return HIWORD(Info.dwFileVersionMS) & "." & LOWORD(Info.dwFileVersionMS) & "." & HIWORD(Info.dwFileVersionLS) & "." & LOWORD(Info.dwFileVersionLS)
     End Function
 
 #End Region
